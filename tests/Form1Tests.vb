@@ -1,0 +1,71 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+' Drives the real Form1 under Xvfb through the serial stand-in: run under stubs/serial.sh, which
+' links ./COM1 and ./DEVICE in one folder and puts device.py on the PATH.
+Public Class Form1Tests
+    Implements IDisposable
+
+    Private ReadOnly form As Form1
+
+    Public Sub New()
+        Environment.CurrentDirectory = IO.Path.GetDirectoryName(Environment.GetEnvironmentVariable("SERIAL_DEVICE"))
+        form = New Form1()
+        form.Show()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        form.Close()
+    End Sub
+
+    Private Function Find(Of T As Control)(ByVal name As String) As T
+        Return CType(form.Controls.Find(name, True)(0), T)
+    End Function
+
+    Private Function Pixel(ByVal x As Integer, ByVal y As Integer) As Integer
+        Return CType(Find(Of PictureBox)("PictureBox1").BackgroundImage, Bitmap).GetPixel(x, y).ToArgb()
+    End Function
+
+    ' How many pixels of the canvas in [x1, x2) by [y1, y2) are not transparent.
+    Private Function Drawn(ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer) As Integer
+        Dim count = 0
+        For x = x1 To x2 - 1
+            For y = y1 To y2 - 1
+                If Pixel(x, y) <> 0 Then count += 1
+            Next
+        Next
+        Return count
+    End Function
+
+    Private Sub Connect()
+        Find(Of Button)("Button1").PerformClick()
+        Assert.False(Find(Of Button)("Button1").Enabled)
+        Assert.True(Find(Of Button)("Button2").Enabled)
+    End Sub
+
+    ' Sends one frame from the device side, then lets the form's timer run long enough to read it.
+    Private Sub Send(ByVal frame As String)
+        Using device = Process.Start(New ProcessStartInfo("device.py", frame) With {.UseShellExecute = False})
+            device.WaitForExit()
+        End Using
+        Dim until = DateTime.Now.AddMilliseconds(300)
+        Do While DateTime.Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(5)
+        Loop
+    End Sub
+
+    <Fact>
+    Public Sub StartListsTheFoundPortAt9600WithDisconnectDisabled()
+        Assert.Equal("COM1", Find(Of ComboBox)("ComboBox1").Text)
+        Assert.Equal("9600", Find(Of ComboBox)("ComboBox2").Text)
+        Assert.True(Find(Of Button)("Button1").Enabled)
+        Assert.False(Find(Of Button)("Button2").Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub ConnectOpensThePortAndATgrFrameIsDrawn()
+        Connect()
+        Send("tgr 4 2 10 20 200 20")
+        Assert.Equal(Color.Red.ToArgb(), Pixel(100, 20))
+    End Sub
+End Class
