@@ -272,8 +272,8 @@ Partial Public Class Form1
                 _port.Read(bytes, 0, 4)
                 ' Text position is two little-endian 16-bit values: bytes 0x20,0x03,0xF4,0x01 give
                 ' x1 = 3*256+32 = 800 and y1 = 1*256+244 = 500.
-                x1 = (bytes(1) << 8) + (bytes(0))
-                y1 = (bytes(3) << 8) + (bytes(2))
+                x1 = (CInt(bytes(1)) << 8) + (bytes(0))
+                y1 = (CInt(bytes(3)) << 8) + (bytes(2))
 
                 dText(txt, x1, y1)
             ElseIf (ftype = "erase") Then
@@ -296,12 +296,12 @@ Partial Public Class Form1
         Dim clr As Color = colors(b(1))
 
         'get the coordinates from the high and low bytes. b(0) is the command - The first byte received off the wire
-        x1 = (b(3) << 8) + (b(2))
+        x1 = (CInt(b(3)) << 8) + (b(2))
         ' Coordinates are little-endian pairs after the command and colour bytes: b(2)=0x2C,
         ' b(3)=0x01 gives x1 = 1*256+44 = 300.
-        y1 = (b(5) << 8) + (b(4))
-        x2 = (b(7) << 8) + (b(6))
-        y2 = (b(9) << 8) + (b(8))
+        y1 = (CInt(b(5)) << 8) + (b(4))
+        x2 = (CInt(b(7)) << 8) + (b(6))
+        y2 = (CInt(b(9)) << 8) + (b(8))
 
         ' b(0) = the command
         ' b(1) = the color. 

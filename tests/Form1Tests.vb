@@ -68,4 +68,57 @@ Public Class Form1Tests
         Send("tgr 4 2 10 20 200 20")
         Assert.Equal(Color.Red.ToArgb(), Pixel(100, 20))
     End Sub
+
+    <Fact>
+    Public Sub TgrCommandsDrawAbove255InTheirColour()
+        Connect()
+        Send("tgr 1 6 300 300 200 100")
+        Assert.Equal(Color.Blue.ToArgb(), Pixel(300, 350))
+        Assert.Equal(0, Pixel(400, 350))
+        Send("tgr 2 5 600 260 100 100")
+        Assert.Equal(Color.Green.ToArgb(), Pixel(650, 310))
+        Send("tgr 3 3 260 420 50 50")
+        Assert.Equal(Color.Orange.ToArgb(), Pixel(285, 445))
+        Send("tgr 4 2 260 280 700 280")
+        Assert.Equal(Color.Red.ToArgb(), Pixel(500, 280))
+        Send("tgr 5 8 700 450 0 0")
+        Assert.Equal(Color.Gray.ToArgb(), Pixel(700, 450))
+    End Sub
+
+    <Fact>
+    Public Sub TgrColourAbove9DrawsNothingAndTheNextFrameStillDraws()
+        Connect()
+        Send("tgr 5 10 300 300 0 0")
+        Assert.Equal(0, Pixel(300, 300))
+        Send("tgr 5 2 300 300 0 0")
+        Assert.Equal(Color.Red.ToArgb(), Pixel(300, 300))
+    End Sub
+
+    <Fact>
+    Public Sub PenFrameWidensTheNextLine()
+        Connect()
+        Send("pen 5")
+        Send("tgr 4 0 260 300 700 300")
+        Assert.Equal(Color.Black.ToArgb(), Pixel(500, 302))
+    End Sub
+
+    <Fact>
+    Public Sub TxtFrameDrawsTextAtItsPosition()
+        Connect()
+        Send("txt Hi 400 300")
+        Assert.Equal(0, Drawn(0, 0, 400, 300))
+        Assert.NotEqual(0, Drawn(400, 300, 440, 340))
+    End Sub
+
+    <Fact>
+    Public Sub EraseFrameAndEraseButtonClearTheCanvas()
+        Connect()
+        Send("tgr 3 2 300 300 20 20")
+        Send("erase")
+        Assert.Equal(0, Pixel(310, 310))
+        Send("tgr 3 2 300 300 20 20")
+        Assert.NotEqual(0, Pixel(310, 310))
+        Find(Of Button)("Button3").PerformClick()
+        Assert.Equal(0, Pixel(310, 310))
+    End Sub
 End Class
