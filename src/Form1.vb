@@ -214,7 +214,7 @@ Partial Public Class Form1
 
         If _port.IsOpen = True Then
             ' Buffered input is discarded so nothing stale is waiting after a reconnect.
-            _port.ReadExisting()
+            _port.DiscardInBuffer()
             _port.Close()
             Button1.Enabled = True
             Button2.Enabled = False

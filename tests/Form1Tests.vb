@@ -121,4 +121,17 @@ Public Class Form1Tests
         Find(Of Button)("Button3").PerformClick()
         Assert.Equal(0, Pixel(310, 310))
     End Sub
+
+    ' Disconnect's Yes runs _port_close behind a modal MsgBox, so the test calls it directly.
+    <Fact>
+    Public Sub CloseAfterDisconnectClosesThePortAndConnectWorksAgain()
+        Connect()
+        Send("tgr 5 2 300 300 0 0")
+        GetType(Form1).GetMethod("_port_close", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, Nothing)
+        Assert.True(Find(Of Button)("Button1").Enabled)
+        Assert.False(Find(Of Button)("Button2").Enabled)
+        Connect()
+        Send("tgr 5 6 310 310 0 0")
+        Assert.Equal(Color.Blue.ToArgb(), Pixel(310, 310))
+    End Sub
 End Class
