@@ -245,15 +245,15 @@ Partial Public Class Form1
 
         Dim txt As String = ""
 
-        ' A 1 ms timeout makes ReadLine throw almost at once when no full line is waiting; the
-        ' empty Catch swallows it so the tick just ends.
-        _port.ReadTimeout = 1
+        ' Lines are read only once a frame has begun to arrive, and each gets up to 500 ms to
+        ' arrive whole; a timeout throws and the empty Catch swallows it so the tick just ends.
+        _port.ReadTimeout = 500
 
         Try
 
             ' The frame type is a whole line ("tgr", "pen", "txt" or "erase"); any other line is
             ' read and dropped.
-            ftype = _port.ReadLine()
+            If _port.BytesToRead > 0 Then ftype = _port.ReadLine()
             If (ftype = "tgr") Then
                 ' The pause gives the 10 payload bytes time to arrive, since Read returns only
                 ' what is already buffered; bytes not read stay 0 because the array is new each

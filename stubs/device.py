@@ -8,6 +8,7 @@ numbers in decimal, to the device end of the pair, encoded as Form1's Timer1_Tic
 import os
 import struct
 import sys
+import time
 
 kind, *args = sys.argv[1:]
 frame = kind.encode() + b"\n"
@@ -18,4 +19,6 @@ elif kind == "pen":
 elif kind == "txt":
     frame += args[0].encode() + b"\n" + struct.pack("<2H", int(args[1]), int(args[2]))
 with open(os.environ.get("SERIAL_DEVICE", "DEVICE"), "wb", buffering=0) as device:
-    device.write(frame)
+    for byte in frame:  # one at a time, at the pace of a device at 9600 baud (10 bits a byte)
+        device.write(bytes([byte]))
+        time.sleep(10 / 9600)

@@ -42,16 +42,17 @@ Public Class Form1Tests
         Assert.True(Find(Of Button)("Button2").Enabled)
     End Sub
 
-    ' Sends one frame from the device side, then lets the form's timer run long enough to read it.
+    ' Sends one frame from the device side while the form's timer runs, and long enough after for
+    ' it to read the rest.
     Private Sub Send(ByVal frame As String)
         Using device = Process.Start(New ProcessStartInfo("device.py", frame) With {.UseShellExecute = False})
-            device.WaitForExit()
+            Dim until = DateTime.MaxValue
+            Do While DateTime.Now < until
+                If until = DateTime.MaxValue AndAlso device.HasExited Then until = DateTime.Now.AddMilliseconds(300)
+                Application.DoEvents()
+                Threading.Thread.Sleep(5)
+            Loop
         End Using
-        Dim until = DateTime.Now.AddMilliseconds(300)
-        Do While DateTime.Now < until
-            Application.DoEvents()
-            Threading.Thread.Sleep(5)
-        Loop
     End Sub
 
     <Fact>
@@ -105,7 +106,7 @@ Public Class Form1Tests
     <Fact>
     Public Sub TxtFrameDrawsTextAtItsPosition()
         Connect()
-        Send("txt Hi 400 300")
+        Send("txt HelloHelloHello 400 300")
         Assert.Equal(0, Drawn(0, 0, 400, 300))
         Assert.NotEqual(0, Drawn(400, 300, 440, 340))
     End Sub
