@@ -59,6 +59,7 @@ Partial Public Class Form1
 
 
         canvas = Graphics.FromImage(workImage)
+        canvas.Dispose()
         ' SetPixel throws outside 0..799 and 0..499; the Catch in Timer1_Tick absorbs it.
         workImage.SetPixel(x1, y1, c)
         PictureBox1.Invalidate()
@@ -75,6 +76,7 @@ Partial Public Class Form1
 
         canvas = Graphics.FromImage(workImage)
         canvas.DrawLine(MyPen, x1, y1, x2, y2)
+        canvas.Dispose()
         PictureBox1.Invalidate()
 
     End Sub
@@ -89,6 +91,7 @@ Partial Public Class Form1
         ' DrawEllipse takes x, y, width and height, so x2 and y2 act as the size, not the far
         ' corner.
         canvas.DrawEllipse(MyPen, x1, y1, x2, y2)
+        canvas.Dispose()
         PictureBox1.Invalidate()
 
 
@@ -103,6 +106,8 @@ Partial Public Class Form1
         canvas = Graphics.FromImage(workImage)
         ' The Rectangle also reads x2 and y2 as width and height.
         canvas.FillEllipse(Mybrush, New Rectangle(x1, y1, x2, y2))
+        canvas.Dispose()
+        Mybrush.Dispose()
         PictureBox1.Invalidate()
 
     End Sub
@@ -115,6 +120,8 @@ Partial Public Class Form1
 
         canvas = Graphics.FromImage(workImage)
         canvas.FillRectangle(Mybrush, New Rectangle(x1, y1, x2, y2))
+        canvas.Dispose()
+        Mybrush.Dispose()
         PictureBox1.Invalidate()
 
 
@@ -145,6 +152,8 @@ Partial Public Class Form1
         canvas = Graphics.FromImage(workImage)
         ' The picture box is 800x500, the same as workImage, so this covers the whole bitmap.
         canvas.FillRectangle(myBrush, New Rectangle(0, 0, PictureBox1.Width, PictureBox1.Height))
+        canvas.Dispose()
+        myBrush.Dispose()
         workImage.MakeTransparent()
         PictureBox1.Invalidate()
 
@@ -158,6 +167,9 @@ Partial Public Class Form1
 
         canvas = Graphics.FromImage(workImage)
         canvas.DrawString(s, txtFont, myBrush, x, y)
+        canvas.Dispose()
+        txtFont.Dispose()
+        myBrush.Dispose()
         PictureBox1.Invalidate()
 
     End Sub
