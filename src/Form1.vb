@@ -58,8 +58,6 @@ Partial Public Class Form1
     Private Sub Set_Pixel(ByVal x1 As Integer, ByVal y1 As Integer, ByVal c As System.Drawing.Color)
 
 
-        canvas = Graphics.FromImage(workImage)
-        canvas.Dispose()
         ' SetPixel throws outside 0..799 and 0..499; the Catch in Timer1_Tick absorbs it.
         workImage.SetPixel(x1, y1, c)
         PictureBox1.Invalidate()
