@@ -125,7 +125,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Function Pen_size(ByVal a As Integer)
+    Private Function Pen_color(ByVal a As Integer)
 
         Dim colors() As Color = {Color.Black, Color.Brown, Color.Red, Color.Orange, Color.Yellow, Color.Green, Color.Blue, Color.Violet, Color.Gray, Color.White, Color.Transparent}
         MyPen.Dispose()
